@@ -1,0 +1,60 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bgwNIC As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cboNIC As ComboBox
+    Friend WithEvents cboFormat As ComboBox
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents lblDLSpeed As Label
+    Friend WithEvents lblULSpeed As Label
+    Friend WithEvents numDLMax As NumericUpDown
+    Friend WithEvents numULMax As NumericUpDown
+    Friend WithEvents sysTray As NotifyIcon
+    Friend WithEvents cboTrayIcon As ComboBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents mnuMain As ContextMenuStrip
+    Friend WithEvents mnuMainOpen As ToolStripMenuItem
+    Friend WithEvents mnuMainExit As ToolStripMenuItem
+    Friend WithEvents ButThemeSwitch As Button
+    Friend WithEvents butSettings As Button
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents butMin As Button
+    Friend WithEvents butClose As Button
+    Friend WithEvents lblTitle As Label
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents butPIN As Button
+    Friend WithEvents cboColourCodeProgress As CheckBox
+    Friend WithEvents chkVerticalProgress As CheckBox
+    Friend WithEvents pnlMain As TableLayoutPanel
+    Friend WithEvents pnlTitle As Panel
+    Friend WithEvents numFontSize As NumericUpDown
+    Friend WithEvents Label10 As Label
+    Friend WithEvents chkShowScale As CheckBox
+    Friend WithEvents chkRunAtStartup As CheckBox
+    Friend WithEvents pnlSettings As TableLayoutPanel
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents numHistorySeconds As NumericUpDown
+    Friend WithEvents numHistorybarSize As NumericUpDown
+    Friend WithEvents Label16 As Label
+    Friend WithEvents lblDLAVG As Label
+    Friend WithEvents lblULAVG As Label
+    Friend WithEvents pnlULText As TableLayoutPanel
+    Friend WithEvents pnlDLText As TableLayoutPanel
+    Friend WithEvents chkShowHistoryText As CheckBox
+    Friend WithEvents Label17 As Label
+    Friend WithEvents progressDL1 As IMonProgressBar
+    Friend WithEvents progressUL1 As IMonProgressBar
+    Friend WithEvents chkShowGraph As CheckBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents mnuMainSpeedTest As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents chkFillGraph As CheckBox
+    Friend WithEvents Label4 As Label
+End Class
