@@ -1,7 +1,7 @@
 Imports System.Net.NetworkInformation
 
 Module modNICMonitor
-    Public instance As String
+    Public instance As String = ""
     Public pc As New PerformanceCounterCategory("Network Interface")
     Public bs As New PerformanceCounter("Network Interface", "Bytes Sent/sec", instance)
     Public br As New PerformanceCounter("Network Interface", "Bytes Received/sec", instance)
