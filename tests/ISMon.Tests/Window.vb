@@ -1,0 +1,37 @@
+Imports Microsoft.Win32
+
+''' <summary>
+''' Opens frmMain as the program does (created, shown, Load and Shown run) on fresh settings, and
+''' runs the window's worker as its timer does.
+''' </summary>
+Module Window
+    Public Const RunKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+
+    Function Open(Optional nic As String = "") As frmMain
+        ISMon.My.Settings.Reset()
+        ISMon.My.Settings.NIC = nic
+        ' Windows always has this key; Mono's registry starts without it.
+        Registry.CurrentUser.CreateSubKey(RunKey).Dispose()
+        Dim f As New frmMain()
+        f.Show()
+        Pump()
+        ' The tests run the worker themselves, one sample at a time.
+        f.timMain.Enabled = False
+        Return f
+    End Function
+
+    Sub Pump()
+        For i = 1 To 10
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ''' <summary>What timMain_Tick does, waited for until the worker has reported.</summary>
+    Sub Sample(f As frmMain)
+        f.bgwNIC.RunWorkerAsync()
+        Do While f.bgwNIC.IsBusy
+            Application.DoEvents()
+        Loop
+        Pump()
+    End Sub
+End Module
