@@ -13,9 +13,9 @@ Partial Public Class frmMain
     ''' Load all settings on startup.
     ''' </summary>
     Private Sub LoadSettings()
-        ' ShowCPU = True takes the window off the taskbar and ticks chkHideWindow. Otherwise the
+        ' HideWindow = True takes the window off the taskbar and ticks chkHideWindow. Otherwise the
         ' window stays on the taskbar.
-        If My.Settings.ShowCPU = True Then
+        If My.Settings.HideWindow = True Then
             Me.ShowInTaskbar = False
             chkHideWindow.Checked = True
         Else
@@ -411,6 +411,10 @@ Partial Public Class frmMain
         ' Shown follows Load. Everything here runs once, and bolFormLoaded is set last so that no
         ' earlier control change is treated as a user edit.
         If bolFormLoaded = False Then
+            ' Under Mono the title label's window is stacked above the title buttons at first
+            ' show; showing the row again stacks its controls in their designer order.
+            pnlTitle.Visible = False
+            pnlTitle.Visible = True
             LoadFormSizePos()
             ' With no adapter saved, the settings panel opens so that one can be chosen.
             If My.Settings.NIC = "" Then
@@ -606,7 +610,7 @@ Partial Public Class frmMain
             My.Settings.ShowGraph = chkShowGraph.Checked
         End If
     End Sub
-    Private Sub mnuMainSpeedTest_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuMainSpeedTest_Click(sender As System.Object, e As System.EventArgs) Handles mnuMainSpeedTest.Click
         Dim p As New Process
         With p
             .StartInfo.FileName = "https://www.speedtest.net"

@@ -137,10 +137,10 @@ Partial Public Class frmMain
         ' taskbar button gone, the tray icon is how the window is reached.
         If Me.chkHideWindow.Checked Then
             Me.ShowInTaskbar = False
-            My.Settings.ShowCPU = True
+            My.Settings.HideWindow = True
         Else
             Me.ShowInTaskbar = True
-            My.Settings.ShowCPU = False
+            My.Settings.HideWindow = False
         End If
     End Sub
 

@@ -20,6 +20,7 @@ Partial Class frmMain
         sysTray = New NotifyIcon(components)
         mnuTray = New ContextMenuStrip(components)
         mnuTrayShow = New ToolStripMenuItem()
+        mnuMainSpeedTest = New ToolStripMenuItem()
         ToolStripSeparator2 = New ToolStripSeparator()
         mnuTrayResetWindow = New ToolStripMenuItem()
         mnuTrayClearHistory = New ToolStripMenuItem()
@@ -242,7 +243,7 @@ Partial Class frmMain
         ' 
         ' mnuTray
         ' 
-        mnuTray.Items.AddRange(New ToolStripItem() {mnuTrayShow, ToolStripSeparator2, mnuTrayResetWindow, mnuTrayClearHistory, ToolStripSeparator3, mnuTrayExit})
+        mnuTray.Items.AddRange(New ToolStripItem() {mnuTrayShow, mnuMainSpeedTest, ToolStripSeparator2, mnuTrayResetWindow, mnuTrayClearHistory, ToolStripSeparator3, mnuTrayExit})
         mnuTray.Name = "mnuTray"
         mnuTray.Size = New Size(294, 160)
         ' 
@@ -251,6 +252,12 @@ Partial Class frmMain
         mnuTrayShow.Name = "mnuTrayShow"
         mnuTrayShow.Size = New Size(293, 36)
         mnuTrayShow.Text = "Open"
+        ' 
+        ' mnuMainSpeedTest
+        ' 
+        mnuMainSpeedTest.Name = "mnuMainSpeedTest"
+        mnuMainSpeedTest.Size = New Size(293, 36)
+        mnuMainSpeedTest.Text = "Speed test"
         ' 
         ' ToolStripSeparator2
         ' 

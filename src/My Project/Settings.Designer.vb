@@ -443,6 +443,18 @@ Namespace My
                 Me("callUpgrade") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>
+        Public Property HideWindow() As Boolean
+            Get
+                Return CType(Me("HideWindow"), Boolean)
+            End Get
+            Set
+                Me("HideWindow") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

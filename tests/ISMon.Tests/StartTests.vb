@@ -1,4 +1,4 @@
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class StartTests
     <Test>
     Sub OpensWithSettingsPanelAndAdaptersListedWhenNoAdapterIsSaved()

@@ -1,5 +1,7 @@
 Imports Microsoft.Win32
 
+<Assembly: Apartment(Threading.ApartmentState.STA)>
+
 ''' <summary>
 ''' Opens frmMain as the program does (created, shown, Load and Shown run) on fresh settings, and
 ''' runs the window's worker as its timer does.
@@ -12,6 +14,20 @@ Module Window
         ISMon.My.Settings.NIC = nic
         ' Windows always has this key; Mono's registry starts without it.
         Registry.CurrentUser.CreateSubKey(RunKey).Dispose()
+        Return Start()
+    End Function
+
+    ''' <summary>Closes the window (its settings are saved) and starts it again on the saved settings.</summary>
+    Function Restart(f As frmMain) As frmMain
+        ' Lets Mono recreate a handle that a property change has dropped, as its message loop would.
+        Pump()
+        f.Close()
+        Pump()
+        ISMon.My.Settings.Reload()
+        Return Start()
+    End Function
+
+    Private Function Start() As frmMain
         Dim f As New frmMain()
         f.Show()
         Pump()
