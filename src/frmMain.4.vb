@@ -318,8 +318,8 @@ Partial Public Class frmMain
                 End If
             End If
 
-            ' tray tip
-            sysTray.Text = lblDLSpeed.Text & vbNewLine & lblULSpeed.Text & vbNewLine & lblPingCurrent.Text & vbNewLine & lblCPUCurrent.Text & vbNewLine & lblRAMCurrent.Text
+            ' tray tip, cut to the 63 characters that a NotifyIcon takes
+            sysTray.Text = Strings.Left(lblDLSpeed.Text & vbNewLine & lblULSpeed.Text & vbNewLine & lblPingCurrent.Text & vbNewLine & lblCPUCurrent.Text & vbNewLine & lblRAMCurrent.Text, 63)
         ElseIf e.ProgressPercentage = 1 Then ' no data
             lblDLSpeed.Text = "Select NIC"
             lblULSpeed.Text = "-"
