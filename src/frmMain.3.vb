@@ -119,7 +119,7 @@ Partial Public Class frmMain
     Private Sub ProgressBarDL(decPCT As Decimal)
         If bolFormLoaded = True Then
             progressDL1.DisplayDrawMaxValueTextOnLeft = True
-            progressDL1.DisplayTextSuffix = "MBit/s"
+            progressDL1.DisplayTextSuffix = strScaleText
             progressDL1.DisplayDontDrawProgressBar = Not My.Settings.ShowProgressbar
             progressDL1.DisplayPeakBar = My.Settings.ShowProgressbar
             progressDL1.DisplayGraph = My.Settings.ShowGraph
@@ -140,7 +140,7 @@ Partial Public Class frmMain
     Private Sub ProgressBarUL(decPCT As Decimal)
         If bolFormLoaded = True Then
             progressUL1.DisplayDrawMaxValueTextOnLeft = True
-            progressUL1.DisplayTextSuffix = "MBit/s"
+            progressUL1.DisplayTextSuffix = strScaleText
             progressUL1.DisplayDontDrawProgressBar = Not My.Settings.ShowProgressbar
             progressUL1.DisplayPeakBar = My.Settings.ShowProgressbar
             progressUL1.DisplayGraph = My.Settings.ShowGraph
