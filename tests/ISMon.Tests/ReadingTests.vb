@@ -46,7 +46,10 @@ Public Class ReadingTests
     Sub SwitchingTheScaleConvertsFixedMaximaAndClearsTheSpeedGraphs()
         Dim f = Window.Open("lo")
         f.numDLMax.Value = 800
-        Window.Sample(f, 2)
+        Window.Sample(f)
+        SendOverLoopback()
+        Window.Sample(f)
+        Assert.That(f.progressUL1.BarPeakValue, [Is].GreaterThan(0))
         f.cboFormat.SelectedIndex = 1
         Assert.That(ISMon.My.Settings.NICScale, [Is].EqualTo(1))
         Assert.That(ISMon.My.Settings.DLMax, [Is].EqualTo(100))
@@ -54,6 +57,7 @@ Public Class ReadingTests
         Assert.That(f.progressDL1.BarPeakValue + f.progressUL1.BarPeakValue + f.progressDL1.BarAVGValue, [Is].EqualTo(0))
         Window.Sample(f)
         Assert.That(f.lblDLSpeed.Text, Does.EndWith(" MByte/s"))
+        Assert.That(f.progressDL1.DisplayTextSuffix & f.progressUL1.DisplayTextSuffix, [Is].EqualTo(" MByte/s MByte/s"))
         f.cboFormat.SelectedIndex = 0
         Assert.That(ISMon.My.Settings.DLMax, [Is].EqualTo(800))
         Assert.That(f.numULMax.Value, [Is].EqualTo(-1))

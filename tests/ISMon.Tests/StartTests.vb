@@ -8,6 +8,8 @@ Public Class StartTests
         Assert.That(f.butSettings.Text, [Is].EqualTo("˄ Settings"))
         Assert.That(f.Panel1.Visible)
         Assert.That(f.cboNIC.Items, Has.Member("lo"))
+        f.cboNIC.SelectedItem = "lo"
+        Assert.That(ISMon.My.Settings.NIC, [Is].EqualTo("lo"))
     End Sub
 
     <Test>
