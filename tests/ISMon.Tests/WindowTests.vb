@@ -118,11 +118,11 @@ Public Class WindowTests
         AssertGraphsEmpty(f)
     End Sub
 
-    <Test>
-    Sub TrayExitClosesAndSaves()
+    ''' <summary>Closes the window with a click and finds it gone and its position saved.</summary>
+    Private Shared Sub AssertClosesAndSaves(click As Action(Of frmMain))
         Dim f = Window.Open("lo")
         f.Left = 33
-        f.mnuTrayExit.PerformClick()
+        click(f)
         Window.Pump()
         Assert.That(f.IsDisposed)
         ISMon.My.Settings.Reload()
@@ -130,14 +130,13 @@ Public Class WindowTests
     End Sub
 
     <Test>
+    Sub TrayExitClosesAndSaves()
+        AssertClosesAndSaves(Sub(f) f.mnuTrayExit.PerformClick())
+    End Sub
+
+    <Test>
     Sub CloseButtonClosesAndSaves()
-        Dim f = Window.Open("lo")
-        f.Width = 640
-        f.butClose.PerformClick()
-        Window.Pump()
-        Assert.That(f.IsDisposed)
-        ISMon.My.Settings.Reload()
-        Assert.That(ISMon.My.Settings.FormWidth, [Is].EqualTo(640))
+        AssertClosesAndSaves(Sub(f) f.butClose.PerformClick())
     End Sub
 
     <Test>
