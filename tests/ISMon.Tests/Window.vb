@@ -16,10 +16,15 @@ Module Window
         Return Start()
     End Function
 
-    ''' <summary>Default settings, and the Run key that Windows always has and Mono's registry lacks.</summary>
+    ''' <summary>
+    ''' Default settings, and the Run key that Windows always has and Mono's registry lacks, without
+    ''' an ISMon value that "Run at startup" left there on this machine.
+    ''' </summary>
     Sub Reset()
         ISMon.My.Settings.Reset()
-        Registry.CurrentUser.CreateSubKey(RunKey).Dispose()
+        Using key = Registry.CurrentUser.CreateSubKey(RunKey)
+            key.DeleteValue("ISMon", False)
+        End Using
     End Sub
 
     ''' <summary>Closes the window (its settings are saved) and starts it again on the saved settings.</summary>
