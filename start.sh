@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Builds ISMon and starts it under Mono. Run it on a desktop, or as: xvfb-run -a bash start.sh
+# Builds ISMon and starts it under Mono. Run it on a desktop, or under Xvfb as the README shows.
 set -euo pipefail
 cd "$(dirname "$0")"
 # Windows always has the per-user Run key that "Run at startup" reads; Mono's registry starts without it.
