@@ -21,7 +21,10 @@ Module Window
     ''' an ISMon value that "Run at startup" left there on this machine.
     ''' </summary>
     Sub Reset()
-        ISMon.My.Settings.Reset()
+        ' Mono's Settings.Reset reloads the values saved before, so each one gets its default here.
+        For Each p As Configuration.SettingsProperty In ISMon.My.Settings.Properties
+            ISMon.My.Settings(p.Name) = Convert.ChangeType(p.DefaultValue, p.PropertyType, Globalization.CultureInfo.InvariantCulture)
+        Next
         Using key = Registry.CurrentUser.CreateSubKey(RunKey)
             key.DeleteValue("ISMon", False)
         End Using
