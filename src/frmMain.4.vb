@@ -113,6 +113,11 @@ Partial Public Class frmMain
     ' Windows Form Events
 
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when a property change (ShowInTaskbar) recreates the handle, so
+        ' this work runs once per window.
+        Static bolLoadDone As Boolean
+        If bolLoadDone = True Then Exit Sub
+        bolLoadDone = True
         ' This must run before any My.Settings read here or in LoadSettings.
         progSettingsUpgrade()
         lblTitle.Text = "ISMon v" & GetAppVersion(False)

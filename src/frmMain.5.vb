@@ -135,6 +135,9 @@ Partial Public Class frmMain
     Private Sub chkHideWindow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkHideWindow.CheckedChanged
         ' This handler has no bolFormLoaded guard, so it also runs while the form loads. With the
         ' taskbar button gone, the tray icon is how the window is reached.
+        ' Under Mono a changed ShowInTaskbar recreates the window, which is placed anew and has the
+        ' title label stacked above the title buttons; both are set back below.
+        Dim pntLocation As Point = Me.Location
         If Me.chkHideWindow.Checked Then
             Me.ShowInTaskbar = False
             My.Settings.HideWindow = True
@@ -142,6 +145,9 @@ Partial Public Class frmMain
             Me.ShowInTaskbar = True
             My.Settings.HideWindow = False
         End If
+        Me.Location = pntLocation
+        pnlTitle.Visible = False
+        pnlTitle.Visible = True
     End Sub
 
     Private Sub mnuShowCPU1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowCPU1.Click

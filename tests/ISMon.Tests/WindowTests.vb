@@ -33,17 +33,36 @@ Public Class WindowTests
     End Sub
 
     <Test>
-    Sub TitleButtonsAreDrawnAboveTheTitle()
+    Sub HideWindowAtRunTimeKeepsTheWindowAndADarkStartStaysDark()
         Dim f = Window.Open()
+        f.ButThemeSwitch.PerformClick()
+        Dim bounds = f.Bounds
+        f.chkHideWindow.Checked = True
+        Window.Pump()
+        Assert.That(f.Bounds, [Is].EqualTo(bounds))
+        Assert.That(f.BackColor, [Is].EqualTo(Color.FromArgb(60, 60, 60)))
+        Assert.That(f.Panel1.Visible)
+        AssertTitleButtonsDrawn(f)
+        f = Window.Restart(f)
+        Assert.That(f.BackColor, [Is].EqualTo(Color.FromArgb(60, 60, 60)))
+        AssertTitleButtonsDrawn(f)
+    End Sub
+
+    <Test>
+    Sub TitleButtonsAreDrawnAboveTheTitle()
+        AssertTitleButtonsDrawn(Window.Open())
+    End Sub
+
+    Private Shared Sub AssertTitleButtonsDrawn(f As frmMain)
+        ' The loading panel covers the window until the worker's first report.
+        Window.Sample(f)
         Using shot As New Bitmap(1, 1)
-            ' The loading panel covers the window until the worker's first report.
-            Window.Sample(f)
             For Each b In {f.butShow, f.butSettings, f.butPIN, f.butMin, f.butClose}
-                ' The left border of a flat button is dark; the title label under it is light.
+                ' A flat button's left border is drawn in its text colour, over the title label.
                 Using g = Graphics.FromImage(shot)
                     g.CopyFromScreen(b.PointToScreen(New Point(0, b.Height \ 2)), Point.Empty, shot.Size)
                 End Using
-                Assert.That(shot.GetPixel(0, 0).GetBrightness(), [Is].LessThan(0.5), b.Name)
+                Assert.That(shot.GetPixel(0, 0).ToArgb(), [Is].Not.EqualTo(f.lblTitle.BackColor.ToArgb()), b.Name)
             Next
         End Using
     End Sub
