@@ -277,7 +277,7 @@ Partial Public Class frmMain
                 Else
                     ProgressBarDL(My.Settings.DLMax)
                     If My.Settings.TrayIcon = 0 Then
-                        TrayIconByPCT(0)
+                        TrayIconByPCT(100)
                     End If
                 End If
             Else
@@ -306,7 +306,7 @@ Partial Public Class frmMain
                 Else
                     ProgressBarUL(My.Settings.ULMax)
                     If My.Settings.TrayIcon = 1 Then
-                        TrayIconByPCT(0)
+                        TrayIconByPCT(100)
                     End If
                 End If
             Else

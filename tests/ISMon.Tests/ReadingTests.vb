@@ -16,6 +16,21 @@ Public Class ReadingTests
         End Using
     End Sub
 
+    ''' <summary>The program's percentage icons as it looks them up, with the name of the last one.</summary>
+    Private Class IconNames
+        Inherits Resources.ResourceManager
+        Public Last As String
+
+        Sub New()
+            MyBase.New("ISMon.Main", GetType(frmMain).Assembly)
+        End Sub
+
+        Public Overrides Function GetObject(name As String, culture As Globalization.CultureInfo) As Object
+            Last = name
+            Return MyBase.GetObject(name, culture)
+        End Function
+    End Class
+
     Private Shared Function Number(text As String) As Decimal
         Return Decimal.Parse(Regex.Match(text, "[\d.,]+").Value)
     End Function
@@ -127,6 +142,23 @@ Public Class ReadingTests
             Window.Sample(f)
             Assert.That(f.sysTray.Icon, [Is].Not.Null, "metric " & metric)
         Next
+        ' A speed above its fixed maximum fills the icon.
+        Dim icons As New IconNames()
+        Dim field = GetType(frmMain).Assembly.GetType("ISMon.My.Resources.Main").GetField("resourceMan", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        field.SetValue(Nothing, icons)
+        Try
+            f.numDLMax.Value = 1
+            f.numULMax.Value = 1
+            For metric = 0 To 1
+                f.cboTrayIcon.SelectedIndex = metric
+                Window.Sample(f)
+                SendOverLoopback()
+                Window.Sample(f)
+                Assert.That(icons.Last, [Is].EqualTo("pct100"), "metric " & metric)
+            Next
+        Finally
+            field.SetValue(Nothing, Nothing)
+        End Try
         ' In MByte/s the five readings come to 64 characters or more, past what a tray tip takes.
         f.cboFormat.SelectedIndex = 1
         Window.Sample(f)
