@@ -307,7 +307,7 @@ Public Class IMonProgressBar
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
     Public Property BarBooleanValue As Decimal
         Get
-            Return decProgressMain
+            Return Convert.ToDecimal(bolBooleanValue)
         End Get
         Set(value As Decimal)
             ' Convert.ToBoolean on a Decimal gives True for any nonzero value. The value goes only
@@ -626,6 +626,7 @@ Public Class IMonProgressBar
             End If
 
             e.Graphics.FillRectangle(bBrush, drawX, drawY, drawW, drawH)
+            bBrush.Dispose()
 
             If bolProgressVertical Then
                 ' Anchors the label at the bar's top centre when vertical, or at its right end and
@@ -679,6 +680,7 @@ Public Class IMonProgressBar
         End If
 
         e.Graphics.FillRectangle(bBrush, drawX, drawY, drawW, drawH)
+        bBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -732,6 +734,7 @@ Public Class IMonProgressBar
         End If
 
         e.Graphics.FillRectangle(bBrush, drawX, drawY, drawW, drawH)
+        bBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -875,6 +878,10 @@ Public Class IMonProgressBar
             'Draw
             e.Graphics.DrawPath(borderPen, gPath)
             e.Graphics.FillPath(usedBrush, gPath)
+            gPath.Dispose()
+            useFont.Dispose()
+            usedBrush.Dispose()
+            borderPen.Dispose()
         End If
     End Sub
 
@@ -936,6 +943,10 @@ Public Class IMonProgressBar
         'Draw
         e.Graphics.DrawPath(borderPen, gPath)
         e.Graphics.FillPath(usedBrush, gPath)
+        gPath.Dispose()
+        useFont.Dispose()
+        usedBrush.Dispose()
+        borderPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -1013,10 +1024,12 @@ Public Class IMonProgressBar
             Next
 
         End If
+        useBrush.Dispose()
     End Sub
 
     Private Function ColorCodeProgress(ByRef theBrush As Brush, decPCT As Decimal, Optional bolDarkenLighten As Boolean = False, Optional bolOverrideColourCode As Boolean = False) As Brush
         'Coded GREEN -> ORANGE -> RED
+        theBrush.Dispose()
         Dim colMain As Color = Nothing
         Dim colLow As Color = Nothing
         Dim colMed As Color = Nothing
@@ -1303,6 +1316,7 @@ Public Class IMonProgressBar
                 e.Graphics.DrawLine(usePen, thePoints(intX), thePoints(intX - 1))
             End If
         Next
+        usePen.Dispose()
 
         If bolFillAreaGraph Then
             'Fill the area under the graph
@@ -1346,6 +1360,7 @@ Public Class IMonProgressBar
                 Dim BackColour As Brush = New SolidBrush(Darken(colBackground, iTransparency))
 
                 e.Graphics.FillPolygon(BackColour, thePoints2)
+                BackColour.Dispose()
             End If
         End If
 
@@ -1424,6 +1439,7 @@ Public Class IMonProgressBar
                 End If
 
                 e.Graphics.FillRectangle(useBrush, makerect)
+                useBrush.Dispose()
             Next
         Else
             For intX = 0 To decArray.Count - 1 Step 1
@@ -1474,6 +1490,7 @@ Public Class IMonProgressBar
                 End If
 
                 e.Graphics.FillRectangle(useBrush, makerect)
+                useBrush.Dispose()
             Next
         End If
 

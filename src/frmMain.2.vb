@@ -2,9 +2,10 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Function GetDPI() As Decimal
-        Dim g = Me.CreateGraphics()
-        ' 96 is the baseline DPI, so 144 DPI gives 1.5.
-        Return New Decimal(g.DpiX / 96.0F)
+        Using g = Me.CreateGraphics()
+            ' 96 is the baseline DPI, so 144 DPI gives 1.5.
+            Return New Decimal(g.DpiX / 96.0F)
+        End Using
     End Function
 
 

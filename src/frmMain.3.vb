@@ -49,10 +49,10 @@ Partial Public Class frmMain
                 If strFilename = "" Then strFilename = Application.LocalUserAppDataPath & "\ISMonScreenshot.png"
                 ' The bitmap uses the full form size, so the capture includes the title row and
                 ' the settings panel when it is open.
-                Dim theImage As New Bitmap(Width, Height)
-                DrawToBitmap(theImage, New Rectangle(0, 0, Width, Height))
-                theImage.Save(strFilename, Imaging.ImageFormat.Png)
-                theImage.Dispose()
+                Using theImage As New Bitmap(Width, Height)
+                    DrawToBitmap(theImage, New Rectangle(0, 0, Width, Height))
+                    theImage.Save(strFilename, Imaging.ImageFormat.Png)
+                End Using
             Catch ex As Exception
             End Try
         End If

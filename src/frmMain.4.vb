@@ -564,15 +564,17 @@ Partial Public Class frmMain
     Private Sub StartupShortcutCreate()
         ' Writes or overwrites the per-user Run value "ISMon" with this executable's path, so
         ' Windows starts it at login.
-        Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True).
-        SetValue("ISMon", Application.ExecutablePath.ToString())
+        Using key = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+            key.SetValue("ISMon", Application.ExecutablePath.ToString())
+        End Using
     End Sub
     ''' <summary>
     ''' Delete Windows auto start entry.
     ''' </summary>
     Private Sub StartupShortcutDelete()
-        Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True).
-       DeleteValue("ISMon")
+        Using key = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+            key.DeleteValue("ISMon")
+        End Using
     End Sub
     ''' <summary>
     ''' Check if auto start registry entry exists.
@@ -582,11 +584,13 @@ Partial Public Class frmMain
         Dim bolReturn As Boolean
         ' A missing value comes back as Nothing, which VB compares equal to an empty string, so it
         ' reads as False.
-        If Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True).GetValue("ISMon") <> "" Then
-            bolReturn = True
-        Else
-            bolReturn = False
-        End If
+        Using key = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+            If key.GetValue("ISMon") <> "" Then
+                bolReturn = True
+            Else
+                bolReturn = False
+            End If
+        End Using
         Return bolReturn
     End Function
     Private Sub numHistorySeconds_ValueChanged(sender As System.Object, e As System.EventArgs) Handles numHistorySeconds.ValueChanged

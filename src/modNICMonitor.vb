@@ -38,6 +38,7 @@ Module modNICMonitor
         Catch ex As Exception
             pingLatency = pingTimeout
         End Try
+        pings.Dispose()
     End Sub
 
     Public Sub GetCPU()
@@ -59,7 +60,9 @@ Module modNICMonitor
 
     Public Sub GetGPU()
         On Error Resume Next
-        gpuValue = GetGPUUsage(GetGPUCounters())
+        Dim gpuCounters As List(Of PerformanceCounter) = GetGPUCounters()
+        gpuValue = GetGPUUsage(gpuCounters)
+        gpuCounters.ForEach(Sub(counter) counter.Dispose())
     End Sub
 
     Public Function GetGPUCounters() As List(Of PerformanceCounter)
