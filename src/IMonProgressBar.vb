@@ -1502,7 +1502,7 @@ Public Class IMonProgressBar
     ''' on/off strip are drawn first without anti-aliasing. Then the chosen smoothing applies to the
     ''' graph, and the labels come last so nothing covers them.
     ''' </summary>
-    Private Sub JGraph_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
+    Private Sub IMonProgressBar_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         'No anti-aliasing just for grid
         e.Graphics.SmoothingMode = SmoothingMode.None
 
@@ -1619,7 +1619,7 @@ Public Class IMonProgressBar
     ''' Anything added to the histories before Load, such as a BarValue set during form setup, is
     ''' dropped here.
     ''' </summary>
-    Private Sub StatBar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub IMonProgressBar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ClearDataSet()
     End Sub
 End Class

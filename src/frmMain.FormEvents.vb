@@ -112,7 +112,7 @@ Partial Public Class frmMain
     End Sub
     ' Windows Form Events
 
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Mono raises Load again when a property change (ShowInTaskbar) recreates the handle, so
         ' this work runs once per window.
         Static bolLoadDone As Boolean
@@ -444,7 +444,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub cboThemeSwitch_Click(sender As System.Object, e As System.EventArgs) Handles ButThemeSwitch.Click
+    Private Sub ButThemeSwitch_Click(sender As System.Object, e As System.EventArgs) Handles ButThemeSwitch.Click
         ' ThemeChange switches the theme. bolDarkMode then holds the new state that is saved.
         ThemeChange()
         If bolFormLoaded = True Then
@@ -465,20 +465,20 @@ Partial Public Class frmMain
         Me.Close()
     End Sub
 
-    Private Sub Label7_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseDown
+    Private Sub lblTitle_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseDown
         If e.Button = MouseButtons.Left Then
             MoveForm = True
             MoveForm_MousePosition = e.Location
         End If
     End Sub
-    Private Sub Label7_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseMove
+    Private Sub lblTitle_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseMove
         If MoveForm = True Then
             ' Mouse coordinates are relative to the title label, which moves with the form. The
             ' offset from the press point is therefore the drag distance.
             Me.Location = Me.Location + (e.Location - MoveForm_MousePosition)
         End If
     End Sub
-    Private Sub Label7_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseUp
+    Private Sub lblTitle_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseUp
         If e.Button = MouseButtons.Left Then
             MoveForm = False
             ' The position is saved only on release, not on every move.
