@@ -26,7 +26,7 @@ Partial Class frmMain
     Friend WithEvents lblTitle As Label
     Friend WithEvents Panel1 As Panel
     Friend WithEvents butPIN As Button
-    Friend WithEvents cboColourCodeProgress As CheckBox
+    Friend WithEvents chkColourCodeProgress As CheckBox
     Friend WithEvents chkVerticalProgress As CheckBox
     Friend WithEvents pnlMain As TableLayoutPanel
     Friend WithEvents pnlTitle As Panel

@@ -67,7 +67,7 @@ Partial Class frmMain
         Label10 = New Label()
         Label16 = New Label()
         Label12 = New Label()
-        cboColourCodeProgress = New CheckBox()
+        chkColourCodeProgress = New CheckBox()
         tblSettingsScreenshot = New TableLayoutPanel()
         numScreenshotTickCount = New NumericUpDown()
         txtScreenshotFilename = New TextBox()
@@ -458,7 +458,7 @@ Partial Class frmMain
         pnlSettings.Controls.Add(cboFormat, 1, 4)
         pnlSettings.Controls.Add(Label16, 0, 5)
         pnlSettings.Controls.Add(Label12, 0, 7)
-        pnlSettings.Controls.Add(cboColourCodeProgress, 1, 7)
+        pnlSettings.Controls.Add(chkColourCodeProgress, 1, 7)
         pnlSettings.Controls.Add(ButThemeSwitch, 0, 20)
         pnlSettings.Controls.Add(tblSettingsScreenshot, 1, 17)
         pnlSettings.Dock = DockStyle.Fill
@@ -870,17 +870,17 @@ Partial Class frmMain
         Label12.Text = "Colour code progressbar"
         Label12.TextAlign = ContentAlignment.MiddleLeft
         ' 
-        ' cboColourCodeProgress
+        ' chkColourCodeProgress
         ' 
-        cboColourCodeProgress.AutoSize = True
-        cboColourCodeProgress.Dock = DockStyle.Fill
-        cboColourCodeProgress.FlatStyle = FlatStyle.Flat
-        cboColourCodeProgress.Location = New Point(374, 228)
-        cboColourCodeProgress.Margin = New Padding(4)
-        cboColourCodeProgress.Name = "cboColourCodeProgress"
-        cboColourCodeProgress.Size = New Size(362, 24)
-        cboColourCodeProgress.TabIndex = 19
-        cboColourCodeProgress.UseVisualStyleBackColor = True
+        chkColourCodeProgress.AutoSize = True
+        chkColourCodeProgress.Dock = DockStyle.Fill
+        chkColourCodeProgress.FlatStyle = FlatStyle.Flat
+        chkColourCodeProgress.Location = New Point(374, 228)
+        chkColourCodeProgress.Margin = New Padding(4)
+        chkColourCodeProgress.Name = "chkColourCodeProgress"
+        chkColourCodeProgress.Size = New Size(362, 24)
+        chkColourCodeProgress.TabIndex = 19
+        chkColourCodeProgress.UseVisualStyleBackColor = True
         ' 
         ' tblSettingsScreenshot
         ' 

@@ -239,7 +239,7 @@ Partial Public Class frmMain
         butMin.ForeColor = theLabelColor
         butClose.ForeColor = theLabelColor
         butPIN.ForeColor = theLabelColor
-        cboColourCodeProgress.ForeColor = theLabelColor
+        chkColourCodeProgress.ForeColor = theLabelColor
         chkVerticalProgress.ForeColor = theLabelColor
         Label10.ForeColor = theLabelColor
         numFontSize.ForeColor = theLabelColor

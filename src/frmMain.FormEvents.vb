@@ -55,7 +55,7 @@ Partial Public Class frmMain
             butPIN.Text = "Pin"
             Me.TopMost = False
         End If
-        cboColourCodeProgress.Checked = My.Settings.ColorCodeProgress
+        chkColourCodeProgress.Checked = My.Settings.ColorCodeProgress
         chkVerticalProgress.Checked = My.Settings.VerticalProgress
         numFontSize.Value = My.Settings.FontSize
         lblDLSpeed.Font = ToSize(lblDLSpeed.Font, CSng(numFontSize.Value))
@@ -499,9 +499,9 @@ Partial Public Class frmMain
         End If
         My.Settings.PinToFront = Me.TopMost
     End Sub
-    Private Sub cboColourCodeProgress_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cboColourCodeProgress.CheckedChanged
+    Private Sub chkColourCodeProgress_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkColourCodeProgress.CheckedChanged
         If bolFormLoaded = True Then
-            My.Settings.ColorCodeProgress = cboColourCodeProgress.Checked
+            My.Settings.ColorCodeProgress = chkColourCodeProgress.Checked
         End If
     End Sub
     Private Sub chkVerticalProgress_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkVerticalProgress.CheckedChanged

@@ -274,7 +274,7 @@ Public Class WindowTests
     <Test>
     Sub DisplayOptionsAreStoredAndReachTheGraphsAndLabels()
         Dim f = Window.Open("lo")
-        f.cboColourCodeProgress.Checked = True
+        f.chkColourCodeProgress.Checked = True
         f.chkVerticalProgress.Checked = False
         f.numFontSize.Value = 14
         f.chkShowScale.Checked = False
