@@ -44,7 +44,7 @@ Public Class IMonProgressBar
 
 
     Private decArray As New List(Of Decimal)
-    Private decArray2 As New List(Of Boolean)
+    Private bolArray As New List(Of Boolean)
 #Region "Colour Alterations"
     Private colLightGraphLine As Color = Color.FromArgb(180, 60, 140, 80)
     Private colLightGraphFill As Color = Color.FromArgb(200, 80, 160, 80)
@@ -1387,10 +1387,10 @@ Public Class IMonProgressBar
         ' Otherwise a BarValue of 0 is red and anything else is green, using fixed named colours
         ' that the colour properties do not change.
         If bolBooleanSeperateValues Then
-            For intX = 0 To decArray2.Count - 1 Step 1
-                If decArray2.Count < intDataSetSize Then
+            For intX = 0 To bolArray.Count - 1 Step 1
+                If bolArray.Count < intDataSetSize Then
                     'Add Padding to Start
-                    theX = intX + (intDataSetSize - decArray2.Count)
+                    theX = intX + (intDataSetSize - bolArray.Count)
                 Else
                     theX = intX
                 End If
@@ -1420,7 +1420,7 @@ Public Class IMonProgressBar
 
                 'Colour check
                 Dim useBrush As Brush
-                If decArray2(intX) = False Then
+                If bolArray(intX) = False Then
                     'red = false
                     If bolDarkMode Then
                         ' 0.8 in dark mode and 1.2 in light mode both darken the block colour,
@@ -1572,10 +1572,10 @@ Public Class IMonProgressBar
     ''' HistoryDataSize.
     ''' </summary>
     Private Sub AddBolValue(theBooleanValue As Boolean)
-        decArray2.Add(theBooleanValue)
+        bolArray.Add(theBooleanValue)
 
-        If decArray2.Count > intDataSetSize Then
-            decArray2.RemoveAt(0)
+        If bolArray.Count > intDataSetSize Then
+            bolArray.RemoveAt(0)
         End If
 
         Invalidate()
@@ -1585,7 +1585,7 @@ Public Class IMonProgressBar
         decProgressSmall = 0
         decProgressPeak = 0
         decArray.Clear()
-        decArray2.Clear()
+        bolArray.Clear()
         Invalidate()
     End Sub
 #End Region
@@ -1604,9 +1604,9 @@ Public Class IMonProgressBar
             End If
         Next
 
-        For intX = 0 To decArray2.Count - 1 Step 1
+        For intX = 0 To bolArray.Count - 1 Step 1
             If intX > (intDataSetSize - 1) Then
-                decArray2.RemoveAt(0)
+                bolArray.RemoveAt(0)
             End If
         Next
 

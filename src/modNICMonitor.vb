@@ -10,7 +10,7 @@ Module modNICMonitor
     Public bytesULPrev As Double = 0
     Public bytesDLPrev As Double = 0
     Public strFormat As String = "N2"
-    Public pc2 As New PerformanceCounter()
+    Public cpuCounter As New PerformanceCounter()
     Public cpuValue As Decimal = 0, gpuValue As Decimal = 0
     Dim gpuInstances As New List(Of PerformanceCounter)
     Public ramValue As Decimal = 0, ramMax As Decimal = 0
@@ -42,14 +42,14 @@ Module modNICMonitor
     End Sub
 
     Public Sub GetCPU()
-        With pc2
+        With cpuCounter
             .CategoryName = "Processor"
             .CounterName = "% Processor Time"
             .InstanceName = "_Total"
         End With
         ' A rate counter's first NextValue returns 0; later calls report load since the previous
         ' call.
-        cpuValue = pc2.NextValue
+        cpuValue = cpuCounter.NextValue
     End Sub
 
     Public Sub GetRAM()
