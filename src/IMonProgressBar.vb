@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 
 Public Class IMonProgressBar
 

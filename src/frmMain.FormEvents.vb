@@ -2,9 +2,7 @@ Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports System.Net.NetworkInformation
 Imports System.Threading
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports Microsoft.Win32
-Imports ISMon.frmMain
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -58,18 +56,18 @@ Partial Public Class frmMain
         chkColourCodeProgress.Checked = My.Settings.ColorCodeProgress
         chkVerticalProgress.Checked = My.Settings.VerticalProgress
         numFontSize.Value = My.Settings.FontSize
-        lblDLSpeed.Font = ToSize(lblDLSpeed.Font, CSng(numFontSize.Value))
-        lblULSpeed.Font = ToSize(lblULSpeed.Font, CSng(numFontSize.Value))
-        lblCPUCurrent.Font = ToSize(lblCPUCurrent.Font, CSng(numFontSize.Value))
-        lblRAMCurrent.Font = ToSize(lblRAMCurrent.Font, CSng(numFontSize.Value))
-        lblPingCurrent.Font = ToSize(lblPingCurrent.Font, CSng(numFontSize.Value))
+        lblDLSpeed.Font = ToSize(lblDLSpeed.Font, numFontSize.Value)
+        lblULSpeed.Font = ToSize(lblULSpeed.Font, numFontSize.Value)
+        lblCPUCurrent.Font = ToSize(lblCPUCurrent.Font, numFontSize.Value)
+        lblRAMCurrent.Font = ToSize(lblRAMCurrent.Font, numFontSize.Value)
+        lblPingCurrent.Font = ToSize(lblPingCurrent.Font, numFontSize.Value)
         ' Average labels are smaller than the current-value labels. For example, size 12 with a
         ' divider of 2 gives 6 points.
-        lblDLAVG.Font = ToSize(lblDLAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-        lblULAVG.Font = ToSize(lblULAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-        lblCPUAVG.Font = ToSize(lblCPUAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-        lblRAMAVG.Font = ToSize(lblRAMAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-        lblPingAVG.Font = ToSize(lblPingAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
+        lblDLAVG.Font = ToSize(lblDLAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+        lblULAVG.Font = ToSize(lblULAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+        lblCPUAVG.Font = ToSize(lblCPUAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+        lblRAMAVG.Font = ToSize(lblRAMAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+        lblPingAVG.Font = ToSize(lblPingAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
         chkShowScale.Checked = My.Settings.ShowScale
         chkShowHistoryText.Checked = My.Settings.ShowHistoryText
         ' True marks the call as coming from load. The checkbox handler passes False.
@@ -524,16 +522,16 @@ Partial Public Class frmMain
             ' before load.
             If numFontSize.Value > 0 Then
                 My.Settings.FontSize = numFontSize.Value
-                lblDLSpeed.Font = ToSize(lblDLSpeed.Font, CSng(numFontSize.Value))
-                lblULSpeed.Font = ToSize(lblULSpeed.Font, CSng(numFontSize.Value))
-                lblCPUCurrent.Font = ToSize(lblCPUCurrent.Font, CSng(numFontSize.Value))
-                lblRAMCurrent.Font = ToSize(lblRAMCurrent.Font, CSng(numFontSize.Value))
-                lblPingCurrent.Font = ToSize(lblPingCurrent.Font, CSng(numFontSize.Value))
-                lblDLAVG.Font = ToSize(lblDLAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-                lblULAVG.Font = ToSize(lblULAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-                lblCPUAVG.Font = ToSize(lblCPUAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-                lblRAMAVG.Font = ToSize(lblRAMAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
-                lblPingAVG.Font = ToSize(lblPingAVG.Font, CSng(numFontSize.Value / decHistoryFontSizeDivider))
+                lblDLSpeed.Font = ToSize(lblDLSpeed.Font, numFontSize.Value)
+                lblULSpeed.Font = ToSize(lblULSpeed.Font, numFontSize.Value)
+                lblCPUCurrent.Font = ToSize(lblCPUCurrent.Font, numFontSize.Value)
+                lblRAMCurrent.Font = ToSize(lblRAMCurrent.Font, numFontSize.Value)
+                lblPingCurrent.Font = ToSize(lblPingCurrent.Font, numFontSize.Value)
+                lblDLAVG.Font = ToSize(lblDLAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+                lblULAVG.Font = ToSize(lblULAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+                lblCPUAVG.Font = ToSize(lblCPUAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+                lblRAMAVG.Font = ToSize(lblRAMAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
+                lblPingAVG.Font = ToSize(lblPingAVG.Font, numFontSize.Value / decHistoryFontSizeDivider)
             End If
         End If
         ' A font change changes the text lengths, so update the tablelayout.
