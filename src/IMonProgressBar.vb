@@ -583,7 +583,7 @@ Public Class IMonProgressBar
     ''' percentage kept free for the average strip: with width 602 and 3, the bar is 583.94 wide and
     ''' the strip starts there.
     ''' </summary>
-    Private Sub SetMainProgress1(value As Decimal, e As PaintEventArgs)
+    Private Sub SetMainProgress(value As Decimal, e As PaintEventArgs)
         If Not bolDontDrawProgressBarAndPeak Then
             Dim drawX As Single
             Dim drawY As Single
@@ -638,10 +638,10 @@ Public Class IMonProgressBar
 
         ' The average strip is drawn even when the main bar and peak are hidden, because this call
         ' is outside the If.
-        SetSmallProgress1(GetAverage(), e)
+        SetSmallProgress(GetAverage(), e)
     End Sub
 
-    Private Sub SetSmallProgress1(value As Decimal, e As PaintEventArgs)
+    Private Sub SetSmallProgress(value As Decimal, e As PaintEventArgs)
         Dim drawX As Single
         Dim drawY As Single
         Dim drawW As Single
@@ -687,7 +687,7 @@ Public Class IMonProgressBar
     ''' edge. It is clamped at the top in vertical mode and near the right border in horizontal
     ''' mode.
     ''' </summary>
-    Private Sub SetPeakProgress1(value As Decimal, e As PaintEventArgs)
+    Private Sub SetPeakProgress(value As Decimal, e As PaintEventArgs)
         Dim drawX As Single
         Dim drawY As Single
         Dim drawW As Single
@@ -1364,7 +1364,7 @@ Public Class IMonProgressBar
         End If
 
         ' With the bar hidden, the newest graph point left in decTheX/decTheY after the loop
-        ' becomes the value label anchor. This replaces the anchor SetMainProgress1 would
+        ' becomes the value label anchor. This replaces the anchor SetMainProgress would
         ' otherwise record.
         If bolDrawCurrentValueLabel And bolDontDrawProgressBarAndPeak Then DrawValueText(e, Convert.ToInt32(decTheX), Convert.ToInt32(decTheY), True)
     End Sub
@@ -1509,10 +1509,10 @@ Public Class IMonProgressBar
         If bolDrawGridlines Then DrawGridLines(e)
 
         'Draw Main Progress - BIG
-        SetMainProgress1(decProgressMain, e)
+        SetMainProgress(decProgressMain, e)
 
         'Draw Peak Progress
-        If bolShowPeakBar Then SetPeakProgress1(GetPeak, e)
+        If bolShowPeakBar Then SetPeakProgress(GetPeak, e)
 
         If bolDrawBooleanBar Then
             DrawOnOffBar(e)
